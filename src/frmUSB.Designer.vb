@@ -57,6 +57,7 @@ Partial Class frmUSB
         Me.DACToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.DACCalibrationToolToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.PolynomialToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
+        Me.LinearInterpolationToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.AdjustPresetsToDACCalibrationToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem()
         Me.initial_comms_timeout = New System.Windows.Forms.Timer(Me.components)
         Me.OpenFileDialog1 = New System.Windows.Forms.OpenFileDialog()
@@ -298,7 +299,7 @@ Partial Class frmUSB
         '
         'DACCalibrationToolToolStripMenuItem
         '
-        Me.DACCalibrationToolToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.PolynomialToolStripMenuItem})
+        Me.DACCalibrationToolToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.PolynomialToolStripMenuItem, Me.LinearInterpolationToolStripMenuItem})
         Me.DACCalibrationToolToolStripMenuItem.Name = "DACCalibrationToolToolStripMenuItem"
         Me.DACCalibrationToolToolStripMenuItem.Size = New System.Drawing.Size(253, 22)
         Me.DACCalibrationToolToolStripMenuItem.Text = "DAC Calibration Tool"
@@ -308,6 +309,12 @@ Partial Class frmUSB
         Me.PolynomialToolStripMenuItem.Name = "PolynomialToolStripMenuItem"
         Me.PolynomialToolStripMenuItem.Size = New System.Drawing.Size(134, 22)
         Me.PolynomialToolStripMenuItem.Text = "Polynomial"
+        '
+        'LinearInterpolationToolStripMenuItem
+        '
+        Me.LinearInterpolationToolStripMenuItem.Name = "LinearInterpolationToolStripMenuItem"
+        Me.LinearInterpolationToolStripMenuItem.Size = New System.Drawing.Size(134, 22)
+        Me.LinearInterpolationToolStripMenuItem.Text = "Linear Interpolation"
         '
         'AdjustPresetsToDACCalibrationToolStripMenuItem
         '
@@ -699,6 +706,7 @@ Partial Class frmUSB
     Friend WithEvents DACCalibrationToolToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents AdjustPresetsToDACCalibrationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents PolynomialToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents LinearInterpolationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents USBIDToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents VendorIDToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
 

@@ -1604,7 +1604,7 @@ Public Class frmUSB
 
     End Sub
 
-    Private Sub LinearInterpolationToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub LinearInterpolationToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles LinearInterpolationToolStripMenuItem.Click
         Dim i As Integer
         For i = 1 To 256
             With DAC_Calibration_Linear.Chart1

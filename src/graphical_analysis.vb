@@ -1,0 +1,3 @@
+Public Class graphical_analysis
+
+End Class
