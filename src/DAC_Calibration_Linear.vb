@@ -85,10 +85,10 @@ Public Class DAC_Calibration_Linear
             End With
         Next j
 
-        For j = 0 To 127
+        For j = 0 To 126
             With Chart1
                 .Column = 1
-                .Row = j + 129
+                .Row = j + 130
                 .Data = y3(j)
             End With
         Next j
@@ -296,10 +296,10 @@ Public Class DAC_Calibration_Linear
                     End With
                 Next j
 
-                For j = 0 To 127
+                For j = 0 To 126
                     With Chart1
                         .Column = 1
-                        .Row = j + 129
+                        .Row = j + 130
                         .Data = y3(j)
                     End With
                 Next j
