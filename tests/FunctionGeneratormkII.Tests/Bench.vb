@@ -59,7 +59,7 @@ Public Module Bench
         WaitFor(Function() Date.Now > until, seconds + 1)
     End Sub
 
-    '''<summary>The program's default form instances, as its own code reaches them.</summary>
+    ''' <summary>The program's default form instances, as its own code reaches them.</summary>
     Friend ReadOnly Property Forms As Function_Generator_mkII.My.MyProject.MyForms
         Get
             Return Function_Generator_mkII.My.MyProject.Forms
@@ -140,7 +140,7 @@ Friend Module Steps
         Return CInt(title.Groups(1).Value)
     End Function
 
-    ''' <summary>Disconnects, waits for the acknowledgement and puts the window away.</summary>
+    ''' <summary>Disconnects, lets the acknowledgement come in and puts the window away.</summary>
     Friend Sub Disconnect(ByVal form As frmUSB)
         form.DisconnectToolStripMenuItem.PerformClick()
         Settle()
