@@ -330,7 +330,7 @@ Partial Class frmUSB
         '
         Me.OpenFileDialog1.AddExtension = False
         Me.OpenFileDialog1.FileName = "OpenFileDialog1"
-        Me.OpenFileDialog1.Filter = """Function Generator Project Files|*.FGP"""
+        Me.OpenFileDialog1.Filter = "Function Generator Project Files|*.FGP"
         Me.OpenFileDialog1.FilterIndex = 0
         '
         'StatusStrip1

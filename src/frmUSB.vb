@@ -94,21 +94,23 @@ Public Class frmUSB
 
         Dim file As System.IO.StreamReader
 
-        ' FileOpen raises an error if the file is missing, and loading stops there.
-        FileOpen(1, "C:\RenleRex\Function Generator mkII\USBIDs.cfg", OpenMode.Input)
-
         Dim line As String
         Dim a As String
 
-        z = 0
-        ' txt holds 51 lines; only the first two are used here.
-        Do While Not EOF(1)
-            txt(z) = LineInput(1)
-            'All information is read to the array then into the appropriate data form
-            z = z + 1
+        ' A missing file, as at the first run, is read as an empty one.
+        If Dir("C:\RenleRex\Function Generator mkII\USBIDs.cfg") <> "" Then
+            FileOpen(1, "C:\RenleRex\Function Generator mkII\USBIDs.cfg", OpenMode.Input)
 
-        Loop
-        FileClose(1)
+            z = 0
+            ' txt holds 51 lines; only the first two are used here.
+            Do While Not EOF(1)
+                txt(z) = LineInput(1)
+                'All information is read to the array then into the appropriate data form
+                z = z + 1
+
+            Loop
+            FileClose(1)
+        End If
 
         ' An empty first line only warns. Loading goes on, and Val of empty text gives 0, so the
         ' vendor id becomes 0.
@@ -749,9 +751,9 @@ Public Class frmUSB
 
 
         x = 0
-        ' Looks for the first line that is exactly one space, stopping at index 64, so only
-        ' Lines(0) to Lines(63) are read. The box needs 64 lines unless such a line comes earlier.
-        Do Until TextBox1.Lines(x) = " "
+        ' Looks for the first line that is exactly one space, stopping at the box's last line or
+        ' at index 64. The lines ahead of it are saved, and the rest of the 64 are "0".
+        Do Until x = TextBox1.Lines.Length OrElse TextBox1.Lines(x) = " "
             x = x + 1
             If (x = 64) Then Exit Do
         Loop
@@ -761,7 +763,7 @@ Public Class frmUSB
 
 
         For i = 0 To 63
-            If i <= j Then
+            If i < j Then
                 sa(1, i) = TextBox1.Lines(i)
             Else
                 sa(1, i) = "0"
@@ -769,7 +771,7 @@ Public Class frmUSB
         Next
 
         x = 0
-        Do Until TextBox2.Lines(x) = " "
+        Do Until x = TextBox2.Lines.Length OrElse TextBox2.Lines(x) = " "
             x = x + 1
             If (x = 64) Then Exit Do
         Loop
@@ -778,7 +780,7 @@ Public Class frmUSB
 
 
         For i = 0 To 63
-            If i <= j Then
+            If i < j Then
                 sa(2, i) = TextBox2.Lines(i)
             Else
                 sa(2, i) = "0"
@@ -787,7 +789,7 @@ Public Class frmUSB
 
 
         x = 0
-        Do Until TextBox3.Lines(x) = " "
+        Do Until x = TextBox3.Lines.Length OrElse TextBox3.Lines(x) = " "
             x = x + 1
             If (x = 64) Then Exit Do
         Loop
@@ -796,7 +798,7 @@ Public Class frmUSB
 
 
         For i = 0 To 63
-            If i <= j Then
+            If i < j Then
                 sa(3, i) = TextBox3.Lines(i)
             Else
                 sa(3, i) = "0"
@@ -804,7 +806,7 @@ Public Class frmUSB
         Next
 
         x = 0
-        Do Until TextBox4.Lines(x) = " "
+        Do Until x = TextBox4.Lines.Length OrElse TextBox4.Lines(x) = " "
             x = x + 1
             If (x = 64) Then Exit Do
         Loop
@@ -813,7 +815,7 @@ Public Class frmUSB
 
 
         For i = 0 To 63
-            If i <= j Then
+            If i < j Then
                 sa(4, i) = TextBox4.Lines(i)
             Else
                 sa(4, i) = "0"
@@ -821,7 +823,7 @@ Public Class frmUSB
         Next
 
         x = 0
-        Do Until TextBox5.Lines(x) = " "
+        Do Until x = TextBox5.Lines.Length OrElse TextBox5.Lines(x) = " "
             x = x + 1
             If (x = 64) Then Exit Do
         Loop
@@ -830,7 +832,7 @@ Public Class frmUSB
 
 
         For i = 0 To 63
-            If i <= j Then
+            If i < j Then
                 sa(5, i) = TextBox5.Lines(i)
             Else
                 sa(5, i) = "0"
@@ -838,7 +840,7 @@ Public Class frmUSB
         Next
 
         x = 0
-        Do Until TextBox6.Lines(x) = " "
+        Do Until x = TextBox6.Lines.Length OrElse TextBox6.Lines(x) = " "
             x = x + 1
             If (x = 64) Then Exit Do
         Loop
@@ -847,7 +849,7 @@ Public Class frmUSB
 
 
         For i = 0 To 63
-            If i <= j Then
+            If i < j Then
                 sa(6, i) = TextBox6.Lines(i)
             Else
                 sa(6, i) = "0"
@@ -855,7 +857,7 @@ Public Class frmUSB
         Next
 
         x = 0
-        Do Until TextBox7.Lines(x) = " "
+        Do Until x = TextBox7.Lines.Length OrElse TextBox7.Lines(x) = " "
             x = x + 1
             If (x = 64) Then Exit Do
         Loop
@@ -864,7 +866,7 @@ Public Class frmUSB
 
 
         For i = 0 To 63
-            If i <= j Then
+            If i < j Then
                 sa(7, i) = TextBox7.Lines(i)
             Else
                 sa(7, i) = "0"
@@ -872,7 +874,7 @@ Public Class frmUSB
         Next
 
         x = 0
-        Do Until TextBox8.Lines(x) = " "
+        Do Until x = TextBox8.Lines.Length OrElse TextBox8.Lines(x) = " "
             x = x + 1
             If (x = 64) Then Exit Do
         Loop
@@ -881,7 +883,7 @@ Public Class frmUSB
 
 
         For i = 0 To 63
-            If i <= j Then
+            If i < j Then
                 sa(8, i) = TextBox8.Lines(i)
             Else
                 sa(8, i) = "0"
@@ -889,7 +891,7 @@ Public Class frmUSB
         Next
 
         x = 0
-        Do Until TextBox9.Lines(x) = " "
+        Do Until x = TextBox9.Lines.Length OrElse TextBox9.Lines(x) = " "
             x = x + 1
             If (x = 64) Then Exit Do
         Loop
@@ -898,7 +900,7 @@ Public Class frmUSB
 
 
         For i = 0 To 63
-            If i <= j Then
+            If i < j Then
                 sa(9, i) = TextBox9.Lines(i)
             Else
                 sa(9, i) = "0"
@@ -907,7 +909,7 @@ Public Class frmUSB
 
 
         x = 0
-        Do Until TextBox10.Lines(x) = " "
+        Do Until x = TextBox10.Lines.Length OrElse TextBox10.Lines(x) = " "
             x = x + 1
             If (x = 64) Then Exit Do
         Loop
@@ -916,7 +918,7 @@ Public Class frmUSB
 
 
         For i = 0 To 63
-            If i <= j Then
+            If i < j Then
                 sa(10, i) = TextBox10.Lines(i)
             Else
                 sa(10, i) = "0"
@@ -924,7 +926,7 @@ Public Class frmUSB
         Next
 
         x = 0
-        Do Until TextBox11.Lines(x) = " "
+        Do Until x = TextBox11.Lines.Length OrElse TextBox11.Lines(x) = " "
             x = x + 1
             If (x = 64) Then Exit Do
         Loop
@@ -933,7 +935,7 @@ Public Class frmUSB
 
 
         For i = 0 To 63
-            If i <= j Then
+            If i < j Then
                 sa(11, i) = TextBox11.Lines(i)
             Else
                 sa(11, i) = "0"
@@ -941,7 +943,7 @@ Public Class frmUSB
         Next
 
         x = 0
-        Do Until TextBox12.Lines(x) = " "
+        Do Until x = TextBox12.Lines.Length OrElse TextBox12.Lines(x) = " "
             x = x + 1
             If (x = 64) Then Exit Do
         Loop
@@ -950,7 +952,7 @@ Public Class frmUSB
 
 
         For i = 0 To 63
-            If i <= j Then
+            If i < j Then
                 sa(12, i) = TextBox12.Lines(i)
             Else
                 sa(12, i) = "0"
@@ -2159,33 +2161,36 @@ Public Class frmUSB
         offset2 = CDbl(txt(12))
         m2 = CDbl(txt(13))
 
-        For a As Integer = 0 To 63 Step 1
-            ' Each sample picks one of three segments by value: up to 64 uses set 0, above 64 up
-            ' to 126 uses set 1, and 127 or more uses set 2. The code is ((x_out − v)/255 −
-            ' m)/offset, rounded, with the sign dropped. Example: x_out 255, v 0, m0 0 and offset0
-            ' 0.004 give 1/0.004 = 250.
-            If (CDbl(TextBox1.Lines(a)) <= 64) Then
-                iout(a) = Math.Round(((x_out - CDbl(TextBox1.Lines(a))) / 255 - m0) / offset0, 0)
-                If iout(a) < 0 Then iout(a) = iout(a) * -1
-            End If
-            If (CDbl(TextBox1.Lines(a)) > 64 AndAlso CDbl(TextBox1.Lines(a)) <= 126) Then
-                iout(a) = Math.Round(((x_out - CDbl(TextBox1.Lines(a))) / 255 - m1) / offset1, 0)
-                If iout(a) < 0 Then iout(a) = iout(a) * -1
-            End If
-            ' A value strictly between 126 and 127 matches no segment and leaves iout(a) at
-            ' whatever it held before.
-            If (CDbl(TextBox1.Lines(a)) >= 127) Then
-                iout(a) = Math.Round(((x_out - CDbl(TextBox1.Lines(a))) / 255 - m2) / offset2, 0)
-                If iout(a) < 0 Then iout(a) = iout(a) * -1
-            End If
-        Next
+        ' Every preset box is corrected, as the polynomial correction does.
+        For Each box As TextBox In New TextBox() {TextBox1, TextBox2, TextBox3, TextBox4, TextBox5, TextBox6, TextBox7, TextBox8, TextBox9, TextBox10, TextBox11, TextBox12}
+            For a As Integer = 0 To 63 Step 1
+                ' Each sample picks one of three segments by value: up to 64 uses set 0, above 64 up
+                ' to 126 uses set 1, and 127 or more uses set 2. The code is ((x_out − v)/255 −
+                ' m)/offset, rounded, with the sign dropped. Example: x_out 255, v 0, m0 0 and offset0
+                ' 0.004 give 1/0.004 = 250.
+                If (CDbl(box.Lines(a)) <= 64) Then
+                    iout(a) = Math.Round(((x_out - CDbl(box.Lines(a))) / 255 - m0) / offset0, 0)
+                    If iout(a) < 0 Then iout(a) = iout(a) * -1
+                End If
+                If (CDbl(box.Lines(a)) > 64 AndAlso CDbl(box.Lines(a)) <= 126) Then
+                    iout(a) = Math.Round(((x_out - CDbl(box.Lines(a))) / 255 - m1) / offset1, 0)
+                    If iout(a) < 0 Then iout(a) = iout(a) * -1
+                End If
+                ' A value strictly between 126 and 127 matches no segment and leaves iout(a) at
+                ' whatever it held before.
+                If (CDbl(box.Lines(a)) >= 127) Then
+                    iout(a) = Math.Round(((x_out - CDbl(box.Lines(a))) / 255 - m2) / offset2, 0)
+                    If iout(a) < 0 Then iout(a) = iout(a) * -1
+                End If
+            Next
 
-        For a As Integer = 0 To 63 Step 1
-            If (a = 0) Then
-                TextBox1.Text = CStr(iout(a))
-            Else
-                TextBox1.Text = TextBox1.Text + Chr(13) + Chr(10) + CStr(iout(a))
-            End If
+            For a As Integer = 0 To 63 Step 1
+                If (a = 0) Then
+                    box.Text = CStr(iout(a))
+                Else
+                    box.Text = box.Text + Chr(13) + Chr(10) + CStr(iout(a))
+                End If
+            Next
         Next
 
     End Sub
@@ -2195,9 +2200,10 @@ Public Class frmUSB
         Dim product_id As Integer
         Dim file As System.IO.StreamWriter
 
+        ' A cancel or a non-number leaves before the file is opened, so the saved ids stay.
+        If Not Integer.TryParse(InputBox("Please provide the vendor id number that you have choosen for the USB interface chip", "Function Generator mkII v1.0 - Vendor ID Number"), vendor_id) Then Exit Sub
+        If Not Integer.TryParse(InputBox("Please provide the product id number that you have choosen for the USB interface chip", "Function Generator mkII v1.0 - Product ID Number"), product_id) Then Exit Sub
         file = My.Computer.FileSystem.OpenTextFileWriter("C:\RenleRex\Function Generator mkII\USBIDs.cfg", False)   'folder must be present on the C:\ drive and trying to open a file that does not exit returns an error.
-        vendor_id = InputBox("Please provide the vendor id number that you have choosen for the USB interface chip", "Function Generator mkII v1.0 - Vendor ID Number")
-        product_id = InputBox("Please provide the product id number that you have choosen for the USB interface chip", "Function Generator mkII v1.0 - Product ID Number")
 
         file.WriteLine(vendor_id)
         file.WriteLine(product_id)

@@ -156,7 +156,7 @@ Public Class CalibrationTests
     End Sub
 
     <Fact>
-    Public Sub LinearFileCorrectsPresetOneOnly()
+    Public Sub LinearFileCorrectsAllTwelvePresets()
         Dim linear As String = Path("DAC Calibration Files/adjust-linear.dcf")
         Using dialogs As New Dialogs("Save", "=" + linear, "Please Select a File", "=" + linear)
             Dim form As frmUSB = Start(False)
@@ -170,8 +170,9 @@ Public Class CalibrationTests
             Assert.True(dialogs.Saw("assumes a linear interpolation correction"))
             ' Up to 64: |((5.1 - v) / 255 - 0) / 0.02|, so 64 gives 11.55; from 127: |((5.1 - v) / 255 -
             ' 0.0803) / 0.019685|, so 255 gives 53.86.
-            Assert.Equal(Repeat({1, 1, 12, 16, 21, 28, 43, 54}), form.TextBox1.Text)
-            Assert.Equal(Repeat({0, 10, 64, 100, 126, 127, 200, 255}), form.TextBox2.Text)
+            For Each box As TextBox In Boxes(form)
+                Assert.Equal(Repeat({1, 1, 12, 16, 21, 28, 43, 54}), box.Text)
+            Next
             form.Hide()
         End Using
     End Sub

@@ -26,7 +26,8 @@ Public Class ProjectTests
     <Fact>
     Public Sub SaveWritesTheBoxesAndOpenBringsThemBack()
         Dim project As String = Path("Saved Projects/saved.FGP")
-        Using dialogs As New Dialogs("Save", "=" + project, "Please Select a File", "=" + project)
+        Dim cut As String = Path("Saved Projects/cut.FGP")
+        Using dialogs As New Dialogs("Save", "=" + project, "Please Select a File", "=" + project, "Save", "=" + cut)
             Dim form As frmUSB = Start(False)
             Fill(form, 200)
             Dim saved As String() = Boxes(form).Select(Function(b) b.Text).ToArray()
@@ -39,6 +40,15 @@ Public Class ProjectTests
             form.OpenToolStripMenuItem.PerformClick()
             Assert.Equal(saved, Boxes(form).Select(Function(b) b.Text).ToArray())
             Assert.Equal("Project loaded: " + project, form.ToolStripStatusLabel1.Text)
+
+            ' A short box is padded with zeros; a box is cut at a line that is one space.
+            form.TextBox2.Text = Lines({7, 8, 9})
+            form.TextBox3.Text = "4" + vbCrLf + "5" + vbCrLf + " " + vbCrLf + "6"
+            form.SaveToolStripMenuItem.PerformClick()
+            Dim written As String() = IO.File.ReadAllLines(cut)
+            Assert.Equal(Lines({7, 8, 9}.Concat(Enumerable.Repeat(0, 61))), String.Join(vbCrLf, written.Skip(64).Take(64)))
+            Assert.Equal(Lines({4, 5}.Concat(Enumerable.Repeat(0, 62))), String.Join(vbCrLf, written.Skip(128).Take(64)))
+            Assert.Equal(written.Skip(128).Take(64), form.TextBox3.Lines)
             form.Hide()
         End Using
     End Sub

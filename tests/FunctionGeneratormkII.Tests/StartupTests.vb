@@ -19,6 +19,12 @@ Public Class StartupTests
                 Assert.Equal("0", Forms.graphical_analysis.MSChar1.Data)
             Next
             form.Hide()
+            ' With no USBIDs.cfg at all, as at the first run, the start goes the same way.
+            IO.File.Delete(Config)
+            form = Start()
+            Assert.Equal(2, dialogs.Seen.Where(Function(s) s.Contains("have not yet been set")).Count())
+            Assert.Equal(zeros, form.TextBox12.Text)
+            form.Hide()
         End Using
     End Sub
 
@@ -27,11 +33,15 @@ Public Class StartupTests
         IO.File.WriteAllText(Config, "")
         Assert.Equal(0, RunChild("usbids 1240 77"))
         Assert.Equal({"1240", "77"}, IO.File.ReadAllLines(Config))
-        Using dialogs As New Dialogs()
+        Using dialogs As New Dialogs("vendor id", "=99", "product id", "Cancel")
             Dim form As frmUSB = Start()
             Assert.False(dialogs.Saw("not yet been set"))
             Assert.Equal(1240, Field(form, "VendorID"))
             Assert.Equal(77, Field(form, "ProductID"))
+            ' Cancelling the second box keeps the saved ids.
+            form.VendorIDToolStripMenuItem.PerformClick()
+            Assert.True(dialogs.Saw("product id"))
+            Assert.Equal({"1240", "77"}, IO.File.ReadAllLines(Config))
             form.Hide()
         End Using
     End Sub
