@@ -29,10 +29,19 @@ case "${1:-}" in
     dotnet build tests/FunctionGeneratormkII.Tests -nologo -v q
     runner="$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe"
     log=$(mktemp)
-    # Mono may fail in its own clean-up after the summary, so the summary decides.
-    timeout 1800 bash -c "$(declare -f display); display mono '$runner' \
-      tests/FunctionGeneratormkII.Tests/bin/Debug/net48/FunctionGeneratormkII.Tests.exe -noshadow -noappdomain" \
-      2>&1 | tee "$log" || true
+    # Mono may fail in its own clean-up after the summary, so the summary decides. libgdiplus
+    # may also crash now and then in freeing a font on Mono's finalizer thread, and Mono then hangs
+    # in its crash report; such a run is stopped and the tests run again, three times at most.
+    for attempt in 1 2 3; do
+      : >"$log"
+      setsid timeout 1800 bash -c "$(declare -f display); display mono '$runner' \
+        tests/FunctionGeneratormkII.Tests/bin/Debug/net48/FunctionGeneratormkII.Tests.exe -noshadow -noappdomain" \
+        >"$log" 2>&1 &
+      while kill -0 $! 2>/dev/null && ! grep -q "Native Crash Reporting" "$log"; do sleep 2; done
+      sleep 2; pkill -KILL -s $! 2>/dev/null || true; wait $! 2>/dev/null || true
+      cat "$log"
+      if grep -q "Total: " "$log" || ! grep -q "Native Crash Reporting" "$log"; then break; fi
+    done
     summary=$(grep -oE "Total: [0-9]+, Errors: [0-9]+, Failed: [0-9]+, Skipped: [0-9]+" "$log" | tail -1)
     read -r total errors failed skipped <<<"$(echo "$summary" | tr -dc '0-9 ' | tr -s ' ')"
     total=${total:-0}; failed=$(( ${failed:-0} + ${errors:-1} ))
