@@ -137,7 +137,7 @@ Public Class DAC_Calibration_Linear
         Dim sw As System.IO.StreamWriter
         Dim file_name As String
         SaveFileDialog1.Filter = "DAC Calibration File (.dcf)|*.dcf"
-        SaveFileDialog1.DefaultExt = "C:\Example Devices\Function Generator mkII\DAC Calibration Files"
+        SaveFileDialog1.InitialDirectory = "C:\Example Devices\Function Generator mkII\DAC Calibration Files"
 
         results = SaveFileDialog1.ShowDialog
         ' A ShowDialog result of 1 is DialogResult.OK.

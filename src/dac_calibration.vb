@@ -94,7 +94,7 @@ Public Class dac_calibration
     Private Sub Button2_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button2.Click
 
         SaveFileDialog1.Filter = "DAC Calibration File (.dcf)|*.dcf"
-        SaveFileDialog1.DefaultExt = ("C:\RenleRex\Function Generator mkII\DAC Calibration Files")
+        SaveFileDialog1.DefaultExt = "dcf"
 
         results = SaveFileDialog1.ShowDialog
 
@@ -137,9 +137,9 @@ Public Class dac_calibration
         SR.WriteLine(i7)
         SR.WriteLine(i8)
         SR.WriteLine(i9)
-        SR.WriteLine(i1)
-        SR.WriteLine(i1)
-        SR.WriteLine(i1)
+        SR.WriteLine(i10)
+        SR.WriteLine(i11)
+        SR.WriteLine(i12)
         SR.WriteLine(bx)
         SR.WriteLine(a)
         SR.WriteLine(b)

@@ -262,7 +262,7 @@ Public Class frmUSB
                     Dim read_month As Byte
                     Dim read_year As Byte
                     Dim read_hour As Byte
-                    Dim read_minute As Byte
+                    Dim read_minute As String
 
                     bytearray(0) = BufferIn(2)
                     bytearray(1) = BufferIn(3)
@@ -279,6 +279,7 @@ Public Class frmUSB
                     read_hour = BufferIn(9)
                     read_minute = BufferIn(10)
 
+                    If read_minute = 0 Then read_minute = "00"
                     If read_minute = 1 Then read_minute = "01"
                     If read_minute = 2 Then read_minute = "02"
                     If read_minute = 3 Then read_minute = "03"

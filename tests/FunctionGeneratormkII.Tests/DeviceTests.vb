@@ -21,7 +21,7 @@ Public Class DeviceTests
 
             ' The second connection is counted on and reports when the first one was made.
             Assert.Equal(firstId + 1, Connect(form))
-            Assert.Contains(String.Format("Last connected: {0}/{1}/{2}  {3}:{4}", first.Day, first.Month, first.Year Mod 1000, first.Hour, first.Minute), form.Text)
+            Assert.Contains(String.Format("Last connected: {0}/{1}/{2}  {3}:{4:00}", first.Day, first.Month, first.Year Mod 1000, first.Hour, first.Minute), form.Text)
             Disconnect(form)
         End Using
     End Sub
