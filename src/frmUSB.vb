@@ -1687,114 +1687,98 @@ Public Class frmUSB
     ''' </summary>
     Private Sub polynomial()
 
-        Dim ysome As Double
-        Dim xsome As Double
-        Dim xerror As Double
+        Dim i1 As Double
+        Dim v0 As Double
+        Dim check1 As Double
         Dim yerror As Double
-        Dim ypolynomial As Double
+        Dim check2 As Double
 
-        Dim total_rows As Integer
-        Dim middle As Integer
-        Dim bottom As Integer
+        Dim b3 As Integer
+        Dim b1 As Integer
+        Dim b2 As Integer
 
-        Dim offset As Double
-        Dim adjust As Double
-        Dim b_array As Integer
+        Dim v2 As Double
+        Dim v1 As Double
+        Dim b0 As Integer
 
-        Dim xcoefficent As Double
-        Dim mcoefficent As Double
-        Dim ccoefficent As Double
-        Dim mbun As Double
-        Dim alsome As Double
-        Dim niet As Double
+        Dim a As Double
+        Dim i5 As Double
+        Dim i6 As Double
+        Dim i4 As Double
+        Dim bx As Double
+        Dim check3 As Double
         Dim delta_tot As Double
-        Dim delta_mbun As Double
-        Dim zwei_axe As Double
+        Dim b As Double
+        Dim discriminant As Double
         Dim quadr_root As Double
         Dim neg_b_x As Double
-        Dim ditch As Double
-        Dim me_starwars As Double
-        Dim offset_sq As Double
+        Dim solution As Double
+        Dim c As Double
+        Dim i3 As Double
         Dim xline As Double
-        Dim xvalue As Double
-        Dim reserved1 As Double
-        Dim reserved2 As Double
-        Dim reserved3 As Double
-        Dim reserved4 As Double
-        Dim reserved5 As Double
-        Dim reserved6 As Double
+        Dim v3 As Double
+        Dim check4 As Double
+        Dim check5 As Double
+        Dim e1 As Double
+        Dim e2 As Double
+        Dim e3 As Double
+        Dim e4 As Double
 
-        Dim m As Double
-        Dim middle_twist(64) As Integer
+        Dim i2 As Double
         Dim x As Integer
-
-
-        Dim sf_c1_1(64) As Integer
-        Dim sf_c1_2(64) As Integer
-        Dim sf_c1_3(64) As Integer
-        Dim sf_c1_4(64) As Integer
-        Dim sf_c1_5(64) As Integer
-        Dim sf_c1_6(64) As Integer
-        Dim sf_c1_7(64) As Integer
-        Dim sf_c1_8(64) As Integer
-        Dim a_array(64) As Integer
-
-        Dim b_roule(64) As Integer
-
-        Dim c_roule(64) As Integer
 
         Dim new_i(64) As Double
 
-        total_rows = CInt(txt(1))
-        bottom = CInt(txt(2))
-        middle = CInt(txt(3))
-        b_array = CInt(txt(4))
+        b3 = txt(1)
+        b2 = txt(2)
+        b1 = txt(3)
+        b0 = txt(4)
 
-        xvalue = txt(5)
-        offset = txt(6)
-        adjust = txt(7)
-        xsome = txt(8)
+        v3 = txt(5)
+        v2 = txt(6)
+        v1 = txt(7)
+        v0 = txt(8)
 
-        ysome = txt(9)
-        m = txt(10)
-        offset_sq = txt(11)
-        mbun = txt(12)
-        mcoefficent = txt(13)
-        ccoefficent = txt(14)
+        i1 = txt(9)
+        i2 = txt(10)
+        i3 = txt(11)
+        i4 = txt(12)
+        i5 = txt(13)
+        i6 = txt(14)
 
         xline = txt(15)
         yerror = txt(16)
         delta_tot = txt(17)
-        zwei_axe = txt(18)
+        discriminant = txt(18)
         quadr_root = txt(19)
         neg_b_x = txt(20)
-        alsome = txt(21)
+        bx = txt(21)
 
-        xcoefficent = txt(22)
-        delta_mbun = txt(23)
-        me_starwars = txt(24)
+        a = txt(22)
+        b = txt(23)
+        c = txt(24)
 
-        xerror = txt(25)
-        ypolynomial = txt(26)
-        niet = txt(27)
-        reserved1 = txt(28)
-        reserved2 = txt(29)
-        reserved3 = txt(30)
-        reserved4 = txt(31)
-        reserved5 = txt(32)
-        reserved6 = txt(33)
+        check1 = txt(25)
+        check2 = txt(26)
+        check3 = txt(27)
+        check4 = txt(28)
+        check5 = txt(29)
+        e1 = txt(30)
+        e2 = txt(31)
+        e3 = txt(32)
+        e4 = txt(33)
 
-        xvalue = txt(34)
-        offset = txt(35)
-        adjust = txt(36)
-        xsome = txt(37)
+        v3 = txt(34)
+        v2 = txt(35)
+        v1 = txt(36)
+        v0 = txt(37)
 
-        ysome = offset - adjust
-        m = 3.95
-        offset_sq = m * ysome
+        i1 = v2 - v1
+        i2 = 3.95
+        i3 = i2 * i1
 
-        mbun = xvalue - xsome
-        mcoefficent = mbun - offset_sq
+        i4 = v3 - v0
+        i5 = i4 - i3
 
 
         'Quadriatic formula, x = (-b (+/-) (sqrt(x ^ 2 - 4 * a * y))) / (2 * a)
@@ -1808,26 +1792,26 @@ Public Class frmUSB
 
 
         'All is added together, (x=(-b + (-Part 4))) / (2 * a) gives us the angle that we can then input into the va to raster the dac system
-        ccoefficent = 60930
+        i6 = 60930
 
-        xcoefficent = (mcoefficent / ccoefficent)
+        a = (i5 / i6)
 
-        delta_mbun = adjust - xsome
-        me_starwars = xsome
+        b = v1 - v0
+        c = v0
 
         For x = 0 To 63 Step 1
 
-            xline = ((xvalue) * TextBox1.Lines(x) / 255)
-            yerror = me_starwars - xline
-            delta_tot = 4 * xcoefficent * yerror
-            zwei_axe = Math.Pow(delta_mbun, 2) + delta_tot
+            xline = v3 * TextBox1.Lines(x) / 255
+            yerror = c - xline
+            delta_tot = 4 * a * yerror
+            discriminant = Math.Pow(b, 2) + delta_tot
             ' If the value under the root is negative, Sqrt gives NaN. NaN fails the < 0 test
-            ' below, so the box shows NaN for that sample. If xcoefficent is 0, the division gives
+            ' below, so the box shows NaN for that sample. If a is 0, the division gives
             ' infinity or NaN instead of a number.
-            quadr_root = Math.Sqrt(zwei_axe)
-            neg_b_x = -delta_mbun + quadr_root
-            ditch = neg_b_x / (2 * xcoefficent)
-            new_i(x) = ditch * -1
+            quadr_root = Math.Sqrt(discriminant)
+            neg_b_x = -b + quadr_root
+            solution = neg_b_x / (2 * a)
+            new_i(x) = solution * -1
             If (new_i(x) < 0) Then
                 new_i(x) = 0
             End If
@@ -1845,16 +1829,16 @@ Public Class frmUSB
         Next
 
         For x = 0 To 63 Step 1
-            xline = ((xvalue) * TextBox2.Lines(x) / 255)
-            yerror = me_starwars - xline
-            delta_tot = 4 * xcoefficent * yerror
-            zwei_axe = Math.Pow(delta_mbun, 2) + delta_tot
+            xline = v3 * TextBox2.Lines(x) / 255
+            yerror = c - xline
+            delta_tot = 4 * a * yerror
+            discriminant = Math.Pow(b, 2) + delta_tot
 
-            quadr_root = Math.Sqrt(zwei_axe)
-            neg_b_x = -delta_mbun + quadr_root
-            ditch = neg_b_x / (2 * xcoefficent)
+            quadr_root = Math.Sqrt(discriminant)
+            neg_b_x = -b + quadr_root
+            solution = neg_b_x / (2 * a)
 
-            new_i(x) = ditch * -1
+            new_i(x) = solution * -1
 
             If (new_i(x) < 0) Then
                 new_i(x) = 0
@@ -1871,16 +1855,16 @@ Public Class frmUSB
         Next
 
         For x = 0 To 63 Step 1
-            xline = ((xvalue) * TextBox3.Lines(x) / 255)
-            yerror = me_starwars - xline
-            delta_tot = 4 * xcoefficent * yerror
-            zwei_axe = Math.Pow(delta_mbun, 2) + delta_tot
+            xline = v3 * TextBox3.Lines(x) / 255
+            yerror = c - xline
+            delta_tot = 4 * a * yerror
+            discriminant = Math.Pow(b, 2) + delta_tot
 
-            quadr_root = Math.Sqrt(zwei_axe)
-            neg_b_x = -delta_mbun + quadr_root
-            ditch = neg_b_x / (2 * xcoefficent)
+            quadr_root = Math.Sqrt(discriminant)
+            neg_b_x = -b + quadr_root
+            solution = neg_b_x / (2 * a)
 
-            new_i(x) = ditch * -1
+            new_i(x) = solution * -1
 
             If (new_i(x) < 0) Then
                 new_i(x) = 0
@@ -1896,16 +1880,16 @@ Public Class frmUSB
             End If
         Next
         For x = 0 To 63 Step 1
-            xline = ((xvalue) * TextBox4.Lines(x) / 255)
-            yerror = me_starwars - xline
-            delta_tot = 4 * xcoefficent * yerror
-            zwei_axe = Math.Pow(delta_mbun, 2) + delta_tot
+            xline = v3 * TextBox4.Lines(x) / 255
+            yerror = c - xline
+            delta_tot = 4 * a * yerror
+            discriminant = Math.Pow(b, 2) + delta_tot
 
-            quadr_root = Math.Sqrt(zwei_axe)
-            neg_b_x = -delta_mbun + quadr_root
-            ditch = neg_b_x / (2 * xcoefficent)
+            quadr_root = Math.Sqrt(discriminant)
+            neg_b_x = -b + quadr_root
+            solution = neg_b_x / (2 * a)
 
-            new_i(x) = ditch * -1
+            new_i(x) = solution * -1
 
             If (new_i(x) < 0) Then
                 new_i(x) = 0
@@ -1922,16 +1906,16 @@ Public Class frmUSB
         Next
 
         For x = 0 To 63 Step 1
-            xline = ((xvalue) * TextBox5.Lines(x) / 255)
-            yerror = me_starwars - xline
-            delta_tot = 4 * xcoefficent * yerror
-            zwei_axe = Math.Pow(delta_mbun, 2) + delta_tot
+            xline = v3 * TextBox5.Lines(x) / 255
+            yerror = c - xline
+            delta_tot = 4 * a * yerror
+            discriminant = Math.Pow(b, 2) + delta_tot
 
-            quadr_root = Math.Sqrt(zwei_axe)
-            neg_b_x = -delta_mbun + quadr_root
-            ditch = neg_b_x / (2 * xcoefficent)
+            quadr_root = Math.Sqrt(discriminant)
+            neg_b_x = -b + quadr_root
+            solution = neg_b_x / (2 * a)
 
-            new_i(x) = ditch * -1
+            new_i(x) = solution * -1
 
             If (new_i(x) < 0) Then
                 new_i(x) = 0
@@ -1948,16 +1932,16 @@ Public Class frmUSB
         Next
 
         For x = 0 To 63 Step 1
-            xline = ((xvalue) * TextBox6.Lines(x) / 255)
-            yerror = me_starwars - xline
-            delta_tot = 4 * xcoefficent * yerror
-            zwei_axe = Math.Pow(delta_mbun, 2) + delta_tot
+            xline = v3 * TextBox6.Lines(x) / 255
+            yerror = c - xline
+            delta_tot = 4 * a * yerror
+            discriminant = Math.Pow(b, 2) + delta_tot
 
-            quadr_root = Math.Sqrt(zwei_axe)
-            neg_b_x = -delta_mbun + quadr_root
-            ditch = neg_b_x / (2 * xcoefficent)
+            quadr_root = Math.Sqrt(discriminant)
+            neg_b_x = -b + quadr_root
+            solution = neg_b_x / (2 * a)
 
-            new_i(x) = ditch * -1
+            new_i(x) = solution * -1
 
             If (new_i(x) < 0) Then
                 new_i(x) = 0
@@ -1974,16 +1958,16 @@ Public Class frmUSB
         Next
 
         For x = 0 To 63 Step 1
-            xline = ((xvalue) * TextBox7.Lines(x) / 255)
-            yerror = me_starwars - xline
-            delta_tot = 4 * xcoefficent * yerror
-            zwei_axe = Math.Pow(delta_mbun, 2) + delta_tot
+            xline = v3 * TextBox7.Lines(x) / 255
+            yerror = c - xline
+            delta_tot = 4 * a * yerror
+            discriminant = Math.Pow(b, 2) + delta_tot
 
-            quadr_root = Math.Sqrt(zwei_axe)
-            neg_b_x = -delta_mbun + quadr_root
-            ditch = neg_b_x / (2 * xcoefficent)
+            quadr_root = Math.Sqrt(discriminant)
+            neg_b_x = -b + quadr_root
+            solution = neg_b_x / (2 * a)
 
-            new_i(x) = ditch * -1
+            new_i(x) = solution * -1
 
             If (new_i(x) < 0) Then
                 new_i(x) = 0
@@ -2000,16 +1984,16 @@ Public Class frmUSB
         Next
 
         For x = 0 To 63 Step 1
-            xline = ((xvalue) * TextBox8.Lines(x) / 255)
-            yerror = me_starwars - xline
-            delta_tot = 4 * xcoefficent * yerror
-            zwei_axe = Math.Pow(delta_mbun, 2) + delta_tot
+            xline = v3 * TextBox8.Lines(x) / 255
+            yerror = c - xline
+            delta_tot = 4 * a * yerror
+            discriminant = Math.Pow(b, 2) + delta_tot
 
-            quadr_root = Math.Sqrt(zwei_axe)
-            neg_b_x = -delta_mbun + quadr_root
-            ditch = neg_b_x / (2 * xcoefficent)
+            quadr_root = Math.Sqrt(discriminant)
+            neg_b_x = -b + quadr_root
+            solution = neg_b_x / (2 * a)
 
-            new_i(x) = ditch * -1
+            new_i(x) = solution * -1
 
             If (new_i(x) < 0) Then
                 new_i(x) = 0
@@ -2027,16 +2011,16 @@ Public Class frmUSB
 
 
         For x = 0 To 63 Step 1
-            xline = ((xvalue) * TextBox9.Lines(x) / 255)
-            yerror = me_starwars - xline
-            delta_tot = 4 * xcoefficent * yerror
-            zwei_axe = Math.Pow(delta_mbun, 2) + delta_tot
+            xline = v3 * TextBox9.Lines(x) / 255
+            yerror = c - xline
+            delta_tot = 4 * a * yerror
+            discriminant = Math.Pow(b, 2) + delta_tot
 
-            quadr_root = Math.Sqrt(zwei_axe)
-            neg_b_x = -delta_mbun + quadr_root
-            ditch = neg_b_x / (2 * xcoefficent)
+            quadr_root = Math.Sqrt(discriminant)
+            neg_b_x = -b + quadr_root
+            solution = neg_b_x / (2 * a)
 
-            new_i(x) = ditch * -1
+            new_i(x) = solution * -1
 
             If (new_i(x) < 0) Then
                 new_i(x) = 0
@@ -2053,16 +2037,16 @@ Public Class frmUSB
         Next
 
         For x = 0 To 63 Step 1
-            xline = ((xvalue) * TextBox10.Lines(x) / 255)
-            yerror = me_starwars - xline
-            delta_tot = 4 * xcoefficent * yerror
-            zwei_axe = Math.Pow(delta_mbun, 2) + delta_tot
+            xline = v3 * TextBox10.Lines(x) / 255
+            yerror = c - xline
+            delta_tot = 4 * a * yerror
+            discriminant = Math.Pow(b, 2) + delta_tot
 
-            quadr_root = Math.Sqrt(zwei_axe)
-            neg_b_x = -delta_mbun + quadr_root
-            ditch = neg_b_x / (2 * xcoefficent)
+            quadr_root = Math.Sqrt(discriminant)
+            neg_b_x = -b + quadr_root
+            solution = neg_b_x / (2 * a)
 
-            new_i(x) = ditch * -1
+            new_i(x) = solution * -1
 
             If (new_i(x) < 0) Then
                 new_i(x) = 0
@@ -2078,16 +2062,16 @@ Public Class frmUSB
             End If
         Next
         For x = 0 To 63 Step 1
-            xline = ((xvalue) * TextBox11.Lines(x) / 255)
-            yerror = me_starwars - xline
-            delta_tot = 4 * xcoefficent * yerror
-            zwei_axe = Math.Pow(delta_mbun, 2) + delta_tot
+            xline = v3 * TextBox11.Lines(x) / 255
+            yerror = c - xline
+            delta_tot = 4 * a * yerror
+            discriminant = Math.Pow(b, 2) + delta_tot
 
-            quadr_root = Math.Sqrt(zwei_axe)
-            neg_b_x = -delta_mbun + quadr_root
-            ditch = neg_b_x / (2 * xcoefficent)
+            quadr_root = Math.Sqrt(discriminant)
+            neg_b_x = -b + quadr_root
+            solution = neg_b_x / (2 * a)
 
-            new_i(x) = ditch * -1
+            new_i(x) = solution * -1
 
             If (new_i(x) < 0) Then
                 new_i(x) = 0
@@ -2103,16 +2087,16 @@ Public Class frmUSB
             End If
         Next
         For x = 0 To 63 Step 1
-            xline = ((xvalue) * TextBox12.Lines(x) / 255)
-            yerror = me_starwars - xline
-            delta_tot = 4 * xcoefficent * yerror
-            zwei_axe = Math.Pow(delta_mbun, 2) + delta_tot
+            xline = v3 * TextBox12.Lines(x) / 255
+            yerror = c - xline
+            delta_tot = 4 * a * yerror
+            discriminant = Math.Pow(b, 2) + delta_tot
 
-            quadr_root = Math.Sqrt(zwei_axe)
-            neg_b_x = -delta_mbun + quadr_root
-            ditch = neg_b_x / (2 * xcoefficent)
+            quadr_root = Math.Sqrt(discriminant)
+            neg_b_x = -b + quadr_root
+            solution = neg_b_x / (2 * a)
 
-            new_i(x) = ditch * -1
+            new_i(x) = solution * -1
 
             If (new_i(x) < 0) Then
                 new_i(x) = 0
