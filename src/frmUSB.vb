@@ -92,11 +92,6 @@ Public Class frmUSB
 
         ' Using the USB vendor id and product ids of your own choice read the text file calaed USBIDs.cfg for the following information:-
 
-        Dim file As System.IO.StreamReader
-
-        Dim line As String
-        Dim a As String
-
         ' A missing file, as at the first run, is read as an empty one.
         If Dir("C:\RenleRex\Function Generator mkII\USBIDs.cfg") <> "" Then
             FileOpen(1, "C:\RenleRex\Function Generator mkII\USBIDs.cfg", OpenMode.Input)
@@ -120,10 +115,8 @@ Public Class frmUSB
 
         'Loads the usb vendor id and product id
 
-        a = Mid(txt(0), 4)
-        line = txt(1)
-        VendorID = CInt(Val(a))
-        ProductID = CInt(Val(line)) 'USB ID"
+        VendorID = CInt(Val(Mid(txt(0), 4)))
+        ProductID = CInt(Val(txt(1))) 'USB ID"
 
         ConnectToHID(Me)
 
@@ -164,7 +157,6 @@ Public Class frmUSB
         Next
 
         ToolStripStatusLabel1.Text = "Function Generator mkII v1.0    " + CStr(Date.Now)
-        Dim u As Integer
 
         ' MSChart rows are 1-based, so rows 1 to 64 hold samples 0 to 63.
         For n = 1 To 64
@@ -205,8 +197,6 @@ Public Class frmUSB
 
     Public Sub OnChanged()
 
-        Dim pHandle As Integer
-        pHandle = hidGetHandle(VendorID, ProductID)
         ' Runs on every change of the device list and turns read notification back on for the
         ' configured ids.
         hidSetReadNotify(hidGetHandle(VendorID, ProductID), True)
@@ -224,8 +214,6 @@ Public Class frmUSB
         Dim n As Integer
         ' Everything below reads the reply from BufferIn(1) onward; byte 0 is never inspected.
         If (hidRead(pHandle, BufferIn(0))) Then
-
-            'app note upto here *****************
 
             If packet = 30 Then
                 'Response from preset installation mode
@@ -632,11 +620,9 @@ Public Class frmUSB
 
     Private Sub NewToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles NewToolStripMenuItem.Click
 
-        Dim a As String
         Dim response As DialogResult
         Dim b As System.IO.FileStream
 
-        a = DateString
         SaveFileDialog1.Filter = "Function Generator Saved Projects|*.FGP"
         response = SaveFileDialog1.ShowDialog()
         If (response = Windows.Forms.DialogResult.OK) Then
@@ -716,14 +702,11 @@ Public Class frmUSB
         Dim x As Integer
         Dim i As Integer
         Dim a As Integer
-        Dim p As Integer
-        Dim b As String
         Dim j As Integer
 
         SaveFileDialog1.Filter = "Function Generator Project Files|*.FGP"
 
         Dim r As String
-        Dim line As String
         Dim file As System.IO.StreamWriter
         Dim f As System.IO.FileStream
 
@@ -746,10 +729,6 @@ Public Class frmUSB
 
         project_name = SaveFileDialog1.FileName
         Dim sa(13, 65) As String
-
-        Dim list As New List(Of String)
-        Dim lineCounter As Integer
-
 
         x = 0
         ' Looks for the first line that is exactly one space, stopping at the box's last line or
@@ -1069,7 +1048,6 @@ Public Class frmUSB
 
         Dim i As Integer
         Dim b As String
-        Dim a As String
         ' z holds 781 lines, so a longer file overflows it. Lines missing from a short file stay
         ' Nothing, which joins as empty text.
         Dim z(780) As String
@@ -1086,8 +1064,6 @@ Public Class frmUSB
             project_name = OpenFileDialog1.FileName
 
             FileOpen(1, OpenFileDialog1.FileName, OpenMode.Input)
-
-            Dim file As System.IO.StreamReader
 
             i = 0
             Do While Not EOF(1)
@@ -1646,8 +1622,6 @@ Public Class frmUSB
             calibration_name = OpenFileDialog1.FileName
 
             FileOpen(1, OpenFileDialog1.FileName, OpenMode.Input)
-
-            Dim file As System.IO.StreamReader
 
             ' txt holds 51 lines (0 to 50), so a longer file overflows it. txt is never cleared,
             ' so lines past the end of a shorter file keep what an earlier load left there.
