@@ -140,8 +140,7 @@ Public Class DAC_Calibration_Linear
         SaveFileDialog1.InitialDirectory = "C:\Example Devices\Function Generator mkII\DAC Calibration Files"
 
         results = SaveFileDialog1.ShowDialog
-        ' A ShowDialog result of 1 is DialogResult.OK.
-        If results = 1 Then
+        If results = DialogResult.OK Then
             file_name = SaveFileDialog1.FileName
         Else
             Exit Sub
@@ -185,7 +184,7 @@ Public Class DAC_Calibration_Linear
 
         results = OpenFileDialog1.ShowDialog
 
-        If results = 1 Then
+        If results = DialogResult.OK Then
             calibration_name = OpenFileDialog1.FileName
             FileOpen(1, OpenFileDialog1.FileName, OpenMode.Input)
             z = 0

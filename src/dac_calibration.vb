@@ -12,8 +12,7 @@ Public Class dac_calibration
     Dim v3, v2, v1, v0 As Double
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
 
-        ' 64 shows the information icon and 48 shows the exclamation icon.
-        MsgBox("Please note that this software uses basic polynomial estimation to determine DAC performance." + Chr(13) + Chr(10) + "Please check to make sure that the graphs represent the behaviour that you have measured", 64, "Function Generator mkII v1.0 - Check Profile Estimate")
+        MsgBox("Please note that this software uses basic polynomial estimation to determine DAC performance." + Chr(13) + Chr(10) + "Please check to make sure that the graphs represent the behaviour that you have measured", MsgBoxStyle.Information, "Function Generator mkII v1.0 - Check Profile Estimate")
 
 
         ' Val returns 0 for empty or non-numeric text, so a blank box means 0 V.
@@ -64,9 +63,9 @@ Public Class dac_calibration
         ' within ±10% of v2. With the example values, f(255)≈5.46 > 4.5 and 1.08 < f(64)≈1.30 <
         ' 1.32. A negative v2 always fails this test.
         If check1 > check2 AndAlso check4 < check5 AndAlso check4 > check3 Then
-            MsgBox("A suitable profile has been estimated, using this profile DAC calibration can be made.", 64, "Function Generator mkII v1.0 - Suitable Profile Estimated")
+            MsgBox("A suitable profile has been estimated, using this profile DAC calibration can be made.", MsgBoxStyle.Information, "Function Generator mkII v1.0 - Suitable Profile Estimated")
         Else
-            MsgBox("A suitable profile has not been determined and significant errors were found, DAC calibration can not be made. Please use binary values as they are.", 48, "Function Generator mkII v1.0  - DAC Profile Not Determined")
+            MsgBox("A suitable profile has not been determined and significant errors were found, DAC calibration can not be made. Please use binary values as they are.", MsgBoxStyle.Exclamation, "Function Generator mkII v1.0  - DAC Profile Not Determined")
         End If
 
         Dim k As Integer
@@ -100,8 +99,7 @@ Public Class dac_calibration
 
         Dim savename As String
 
-        ' DialogResult.OK is 1. Cancel leaves without writing anything.
-        If results = 1 Then
+        If results = DialogResult.OK Then
             savename = SaveFileDialog1.FileName
         Else
             Exit Sub
@@ -173,7 +171,7 @@ Public Class dac_calibration
 
         results = OpenFileDialog1.ShowDialog
 
-        If results = 1 Then
+        If results = DialogResult.OK Then
             calibration_name = OpenFileDialog1.FileName
 
             FileOpen(1, OpenFileDialog1.FileName, OpenMode.Input)
@@ -189,7 +187,7 @@ Public Class dac_calibration
             ' byte-order mark before the first line. LineInput returns that mark as these three
             ' characters ahead of the "1", so this literal must include them.
             If how <> "ï»¿1" Then
-                MsgBox("Incorrect calibration file opened, this calibration tool is for polynomial modelling. The file opened not a polynomial calibration file" + Chr(13) + Chr(10) + "Please try another modelling option", 48, "Function Generator mkII - Incorrect Calibration File Loaded")
+                MsgBox("Incorrect calibration file opened, this calibration tool is for polynomial modelling. The file opened not a polynomial calibration file" + Chr(13) + Chr(10) + "Please try another modelling option", MsgBoxStyle.Exclamation, "Function Generator mkII - Incorrect Calibration File Loaded")
                 Exit Sub
             End If
 
@@ -276,9 +274,9 @@ Public Class dac_calibration
             check5 = v2 * (1.1)
 
             If check1 > check2 AndAlso check4 < check5 AndAlso check4 > check3 Then
-                MsgBox("A suitable profile has been estimated, using this profile DAC calibration can be made.", 64, "Function Generator mkII v1.0 - Suitable Profile Estimated")
+                MsgBox("A suitable profile has been estimated, using this profile DAC calibration can be made.", MsgBoxStyle.Information, "Function Generator mkII v1.0 - Suitable Profile Estimated")
             Else
-                MsgBox("A suitable profile has not been determined and significant errors were found, DAC calibration can not be made. Please use binary values as they are.", 48, "Function Generator mkII v1.0  - DAC Profile Not Determined")
+                MsgBox("A suitable profile has not been determined and significant errors were found, DAC calibration can not be made. Please use binary values as they are.", MsgBoxStyle.Exclamation, "Function Generator mkII v1.0  - DAC Profile Not Determined")
             End If
 
             Dim k As Integer

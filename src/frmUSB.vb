@@ -713,8 +713,7 @@ Public Class frmUSB
 
         r = CStr(SaveFileDialog1.ShowDialog())
 
-        ' ShowDialog returns 1 for OK; any other result leaves without saving.
-        If (r = 1) Then
+        If (r = DialogResult.OK) Then
             project_name = SaveFileDialog1.FileName
         Else
             Exit Sub
@@ -1059,8 +1058,7 @@ Public Class frmUSB
 
         b = CStr(OpenFileDialog1.ShowDialog())
 
-        ' ShowDialog returns 1 for OK.
-        If (b = 1) Then
+        If (b = DialogResult.OK) Then
             project_name = OpenFileDialog1.FileName
 
             FileOpen(1, OpenFileDialog1.FileName, OpenMode.Input)
@@ -1616,8 +1614,7 @@ Public Class frmUSB
 
         results = CStr(OpenFileDialog1.ShowDialog())
 
-        ' ShowDialog returns 1 for OK, and the string "1" compares equal to it once converted.
-        If (results = 1) Then
+        If (results = DialogResult.OK) Then
 
             calibration_name = OpenFileDialog1.FileName
 
