@@ -1,6 +1,6 @@
 Imports AxMSChart20Lib
 
-''' <summary>Jobs 15 to 17: the two DAC calibration windows and the preset correction.</summary>
+''' <summary>The two DAC calibration windows and the preset correction.</summary>
 Public Class CalibrationTests
 
     Private Shared Function Cell(ByVal chart As AxMSChart, ByVal column As Integer, ByVal row As Integer) As Double

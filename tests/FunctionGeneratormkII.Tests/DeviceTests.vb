@@ -1,4 +1,4 @@
-''' <summary>Jobs 6 to 10: connect, disconnect, factory presets, get wave data, upload.</summary>
+''' <summary>Connect, disconnect, factory presets, get wave data, upload.</summary>
 Public Class DeviceTests
 
     <Fact>

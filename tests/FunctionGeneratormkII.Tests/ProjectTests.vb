@@ -1,4 +1,4 @@
-''' <summary>Jobs 11 to 14: new, save and open projects, and the preset preview.</summary>
+''' <summary>New, save and open projects, and the preset preview.</summary>
 Public Class ProjectTests
 
     Private Shared Sub Fill(ByVal form As frmUSB, ByVal seed As Integer)

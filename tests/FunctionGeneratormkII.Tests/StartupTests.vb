@@ -1,4 +1,4 @@
-''' <summary>Jobs 1 to 5: start-up, USB ids, exit and closing, About, plug events.</summary>
+''' <summary>Start-up, USB ids, exit and closing, About, plug events.</summary>
 Public Class StartupTests
 
     <Fact>
